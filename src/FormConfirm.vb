@@ -1,0 +1,5 @@
+''' <summary>
+''' Buttons close it returning DialogResult Yes or No; no close box.
+''' </summary>
+Public Class FormConfirm
+End Class

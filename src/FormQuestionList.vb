@@ -1,0 +1,194 @@
+Imports System.Drawing
+''' <summary>
+''' Lists the questions from FormChoice, numbered and painted with a private math font, and sizes
+''' the picture box to fit them.
+''' </summary>
+Public Class FormQuestionList
+    '--------------------------------------------------------------------------------
+    Private Question As New List(Of String)
+    Private MyFont As Font
+    Private Const MyF As String = "MyF"
+    Private QuestionListData As New List(Of String)
+    Private Const LFU As Single = 22.0F
+    Private Const FullWidth As Single = 14.3F   '全角文字のPitch
+    Private Const MBar As String = "¥"          'マイナス記号
+
+
+    '--------------------------------------------------------------------------
+    Private Sub FormQuestionList_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Question = FormChoice.Question
+        Dim WorkList As New List(Of String)                 '問と問題のみのリスト
+        Dim Num As Integer = 0
+
+        For Each Kari In Question
+
+            ' One-digit numbers get an extra space so "問 9" lines up with "問10".
+            If (Num + 1).ToString.Length = 1 Then
+                WorkList.Add("問" & " " & (Num + 1).ToString & "  " & Kari)
+            Else
+                WorkList.Add("問" & (Num + 1).ToString & "  " & Kari)
+            End If
+            Num += 1
+        Next
+
+        '<<< Editing String>>>
+        '<<< Step2:Editing 設問数×色×"文字列【スペース】型"の文字列>>>
+        Dim MyBPD As New BuildPaintData(WorkList, PicQuestionList)
+        Dim ListRetun As List(Of String) = MyBPD.Result( )       '色×文字列【位置】型が戻る
+        '<<< Edited>>>
+
+        'Pix計算に使用するList
+        Dim PTempX As New List(Of String)                   '文字列
+        Dim PTempY As New List(Of String)                   '座標
+
+        For Each item In ListRetun
+            ' Each item holds segments joined by "#". Each segment holds "@"-separated fields:
+            ' text, font tag, colour, X and Y. A segment with fewer than five fields throws.
+            Dim LineOnly() As String = item.Split("#")
+
+            For Each Line In LineOnly
+                Dim WorkT() As String = Line.Split("@")
+                PTempX.Add(WorkT(3))
+                PTempY.Add(WorkT(4))
+            Next
+        Next
+        '
+        Dim MaxX As Single = 0                               'X座標最大値
+        Dim MaxY As Single = 0                               'Y座標最大値
+
+        For Each item In PTempX
+            ' The coordinate string is compared as a number here, so "9" is not taken as greater
+            ' than "10".
+            If item > MaxX Then MaxX = item
+        Next
+
+        For Each item In PTempY
+            If item > MaxY Then MaxY = item
+        Next
+
+        ' 28.6 is twice FullWidth, leaving room after the segment that starts furthest right.
+        PicQuestionList.Width = MaxX + 28.6F
+        ' One LFU above and one below the lowest start; for MaxY 200 the height is 244.
+        PicQuestionList.Height = LFU + MaxY + LFU
+        Me.ClientSize = New Size(PicQuestionList.Location.X + PicQuestionList.Width + 12,
+                                 PicQuestionList.Location.Y + PicQuestionList.Height + 12)
+
+        QuestionListData = MyBPD.Result()
+        PicQuestionList.Invalidate()
+    End Sub
+
+    '--------------------------------------------------------------------------------
+    Private Sub PicQuestionList_Paint(sender As Object,
+                                      e As System.Windows.Forms.PaintEventArgs) _
+                                      Handles PicQuestionList.Paint
+        Dim off_X As Single = 10     '左オフセット
+        ' off_Y becomes 20 when the first entry contains MBar; an empty QuestionListData throws on
+        ' that check.
+        Dim off_Y As Single = 10     '上オフセット
+        'off_Y
+        If QuestionListData(0).Contains(MBar) Then
+            off_Y = 10 * 2
+        Else
+            off_Y = 10
+        End If
+
+        Dim MyFontSize As Single = 10
+        Dim MyFont2 As Font
+
+        'フォントの設定
+        Dim SetF As New Drawing.Text.PrivateFontCollection
+        SetF.AddFontFile(Application.StartupPath & "\Parts\MathAppli.ttf")
+        ' The math font is rebuilt on every paint and disposed at the end of it.
+        MyFont = New Font(SetF.Families(0), 12.5F)
+        MyFont2 = New Font("メイリオ", MyFontSize)
+        '
+        '各リストにPaintする
+        For Each Kari1 In QuestionListData
+            Dim Sprit1() As String = Kari1.Split("#")
+
+            For Each Kari2 In Sprit1
+                Dim Workt() As String = Kari2.Split("@")    '文字列の構成要素
+
+                Dim WorkT1 As String = Workt(0)     '文字列
+                Dim WorkT2 As String = Workt(1)     'フォント
+                Dim MyF As Font
+
+                ' The local MyF shadows the constant, so the class-qualified name is needed to
+                ' compare against the "MyF" font tag.
+                If WorkT2 = FormQuestionList.MyF Then       '計算文字用フォント選択
+                    MyF = MyFont
+                Else
+                    MyF = MyFont2                              '通常文字用フォント
+                End If
+
+                Dim WorkT3 As String = Workt(2)     '色
+                Dim MyB As Brush = Brushes.Black    '黒色用
+                '
+                Dim PX As Single = off_X + CSng(Workt(3))
+                Dim PY As Single = off_Y + CSng(Workt(4))
+
+                e.Graphics.SmoothingMode =
+                            Drawing2D.SmoothingMode.HighQuality     'オブジェク散を滑らかにする
+                e.Graphics.DrawString(WorkT1, MyF, MyB, PX, PY)
+            Next
+        Next
+
+        SetF.Dispose( )
+        '
+        MyFont.Dispose( )
+    End Sub
+
+    '---------------------------------------------------------------------------------
+    Private Function Pitch(Ltr As String) As Single
+        Dim PichSize As Single              '文字ピッチ
+        Dim MyFont As Font
+
+        Select Case Ltr
+            Case " "
+                ' A space gets a fixed pitch because typographic measuring gives a lone space no
+                ' width.
+                PichSize = 10
+
+                Return PichSize
+
+            Case Else
+                '
+                'Font-指定フォント TbxInput-表示する入力文字列
+                '最大幅をMeasureStringで求める
+                'MeasureStringは異なる文字なのに同じ幅を返す場合があるため
+                '１文字づつ求める
+
+                If AscW(Ltr) > 256 Then     '全角文字
+                    ' AscW reads only the first character; above 256 it is measured in Meiryo,
+                    ' otherwise in the math font.
+                    MyFont = New Font("メイリオ", 10.0!)
+                Else
+                    Using SetF As New Drawing.Text.PrivateFontCollection
+                        SetF.AddFontFile(Application.StartupPath & "\Parts\MathAppli.ttf")
+                        MyFont = New Font(SetF.Families(0), 12.5F)
+                    End Using
+                End If
+        End Select
+
+        ' U+3000 (ideographic space) is measured as "あ" so it gets a full-width pitch.
+        If AscW(Ltr) = 12288 Then Ltr = "あ"
+
+        PichSize = 10
+        Dim BMP As Bitmap
+        BMP = New Bitmap(100, 100)
+        Dim G As Graphics = Graphics.FromImage(BMP)
+
+        Dim SF As New StringFormat(StringFormat.GenericTypographic)
+        Dim Size As SizeF = G.MeasureString(Ltr, MyFont, 1000, SF)
+        PichSize = Size.Width
+        PichSize = 10 * PichSize   'きりのいい数値になおす
+        ' Rounds to one decimal and adds 1: a width of 7.34 becomes 73, then 8.3.
+        Dim NUM As Integer = CInt(PichSize)
+
+        PichSize = (NUM / 10.0F) + 1
+
+        Return PichSize
+
+    End Function
+
+End Class
