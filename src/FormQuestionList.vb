@@ -138,57 +138,5 @@ Public Class FormQuestionList
         MyFont.Dispose( )
     End Sub
 
-    '---------------------------------------------------------------------------------
-    Private Function Pitch(Ltr As String) As Single
-        Dim PichSize As Single              '文字ピッチ
-        Dim MyFont As Font
-
-        Select Case Ltr
-            Case " "
-                ' A space gets a fixed pitch because typographic measuring gives a lone space no
-                ' width.
-                PichSize = 10
-
-                Return PichSize
-
-            Case Else
-                '
-                'Font-指定フォント TbxInput-表示する入力文字列
-                '最大幅をMeasureStringで求める
-                'MeasureStringは異なる文字なのに同じ幅を返す場合があるため
-                '１文字づつ求める
-
-                If AscW(Ltr) > 256 Then     '全角文字
-                    ' AscW reads only the first character; above 256 it is measured in Meiryo,
-                    ' otherwise in the math font.
-                    MyFont = New Font("メイリオ", 10.0!)
-                Else
-                    Using SetF As New Drawing.Text.PrivateFontCollection
-                        SetF.AddFontFile(Application.StartupPath & "\Parts\MathAppli.ttf")
-                        MyFont = New Font(SetF.Families(0), 12.5F)
-                    End Using
-                End If
-        End Select
-
-        ' U+3000 (ideographic space) is measured as "あ" so it gets a full-width pitch.
-        If AscW(Ltr) = 12288 Then Ltr = "あ"
-
-        PichSize = 10
-        Dim BMP As Bitmap
-        BMP = New Bitmap(100, 100)
-        Dim G As Graphics = Graphics.FromImage(BMP)
-
-        Dim SF As New StringFormat(StringFormat.GenericTypographic)
-        Dim Size As SizeF = G.MeasureString(Ltr, MyFont, 1000, SF)
-        PichSize = Size.Width
-        PichSize = 10 * PichSize   'きりのいい数値になおす
-        ' Rounds to one decimal and adds 1: a width of 7.34 becomes 73, then 8.3.
-        Dim NUM As Integer = CInt(PichSize)
-
-        PichSize = (NUM / 10.0F) + 1
-
-        Return PichSize
-
-    End Function
 
 End Class

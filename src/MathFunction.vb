@@ -69,6 +69,7 @@ Module MathFunction
     ''' index: "+2(+x-3)=-4" gives "+2(+x-3)", "=", "-4". The input must not already hold "@", "#"
     ''' or "$".
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
     Function TakeToPiece(Fm As String) As String()
         '(を使って展開された要素を切り離す
         Dim Ot As Integer = 0
@@ -158,6 +159,7 @@ Module MathFunction
     ''' Undoes Restore for display. Unit coefficients, the leading "+" and any "+" after "=" or "("
     ''' are dropped, so "+1x-1(+2x+3)" reads "x-(2x+3)".
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
     Function Make(Fm As String) As String
         For Each P As String In GetVars(Fm)
             Fm = Fm.Replace("-1" & P, "-" & P)
@@ -175,6 +177,7 @@ Module MathFunction
     '符号がない場合は符号をつけてだけ返す
     '必要なもの：CoTrim,VarTrim,AddSign,CFract,PointUnder,
     'GCD,LCM,Add,Mlt,Inverse,Div→残りは要素を繋げる操作
+    <System.Runtime.CompilerServices.Extension>
     Function CoTrim(Term As String) As String
         ' A bare sign or nothing left after removing letters means a coefficient of 1, so "-x"
         ' gives "-1" and "x²" gives "+1".
@@ -190,6 +193,7 @@ Module MathFunction
         End Select
         Return AddSign(Term)
     End Function
+    <System.Runtime.CompilerServices.Extension>
     Function VarTrim(Term As String) As String
         ' Returns the letter part, which is empty for a constant. "²" and "³" are kept, so "x²"
         ' and "x" differ unless PowerBreak ran first.
@@ -264,6 +268,7 @@ Module MathFunction
     ''' sum returns "+0" with no letter, which CombineLikeTerms tests for. Example: "+1/2x" and
     ''' "+1/3x" give "+5/6x".
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
     Function Add(T1 As String, T2 As String) As String
 
         '足し算
@@ -309,6 +314,7 @@ Module MathFunction
     ''' Multiplies coefficients as fractions and joins both letter parts, then InOdr sorts them:
     ''' "-1" and "+3x" give "-3x". Transpose uses this to move terms across "=".
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
     Function Mlt(T1 As String, T2 As String) As String
         ' Only the exact text "0" takes this shortcut; a signed zero goes through the fraction
         ' steps.
@@ -355,6 +361,7 @@ Module MathFunction
     ''' The sign is split off first and added back after numerator and denominator swap: "-2/3"
     ''' gives "-3/2" and "4" gives "+1/4".
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
     Function Inverse(N As String) As String
         '逆数
         Dim Up As Integer : Dim Down As Integer
