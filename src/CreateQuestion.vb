@@ -330,7 +330,7 @@ LOOP01:
             ' 70% of multipliers are positive, drawn from 2 upward. 30% are negative, drawn from
             ' -1 downward, so "-(...)" can appear.
             Case Is < 7
-                Do Until (n0 <> 0) And (Math.Abs(n0) <> Math.Abs(n1)) And (Math.Abs(n1) <> Math.Abs(n2))
+                Do Until (n0 <> 0) And (Math.Abs(n0) <> Math.Abs(n1)) And (Math.Abs(n0) <> Math.Abs(n2))
                     n0 = cRnd.Next(2, W1)
                 Loop
             Case Else
@@ -377,7 +377,7 @@ LOOP01:
         PN = cRnd.Next(0, 10)
         Select Case PN
             Case Is < 7
-                Do Until (n2 <> 0) And (Math.Abs(n2) <> Math.Abs(n0)) And (Math.Abs(n0) <> Math.Abs(n1))
+                Do Until (n2 <> 0) And (Math.Abs(n2) <> Math.Abs(n0)) And (Math.Abs(n2) <> Math.Abs(n1))
                     n2 = cRnd.Next(2, W1)
                 Loop
             Case Else

@@ -45,8 +45,8 @@ Public Class CreateQuestion000
             ' The two coefficients are nonzero with different magnitudes, so the letter terms
             ' never cancel to 0. Their sum stays below 10 in magnitude.
             Do Until (Math.Abs(n1 + n2) < 10) And (n1 <> 0) And (n2 <> 0) And (Math.Abs(n1) <> Math.Abs(n2))
-                n1 = r.Next(-10, 10) '正負の+-9をセット
-                n2 = r.Next(-10, 10)
+                n1 = r.Next(-9, 10) '正負の+-9をセット
+                n2 = r.Next(-9, 10)
             Loop
             y = r.Next(0, 3) '　の文字（a,x,y）をセット
             s1 = s(y) 'セットされた乱数値から文字を決定
@@ -73,7 +73,7 @@ Public Class CreateQuestion000
             ' Subtracting a negative gives n1+n2, e.g. -4x-(-2x) gives -2x. |n1| must differ from
             ' n2, which excludes a zero result.
             Do Until (Math.Abs(n1 + n2) < 10) And (n1 <> 0) And (Math.Abs(n1) <> n2)
-                n1 = r.Next(-10, 10)
+                n1 = r.Next(-9, 10)
                 n2 = r.Next(1, 10)
             Loop
             y = r.Next(0, 3)

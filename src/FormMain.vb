@@ -227,7 +227,6 @@ Public Class FormMain
                         Pn1 = New Point(-PX + AX + 50, KotaeLineYL + AY)
                         Pn2 = New Point(CInt(AX + KotaeLineMeasure) + 50 + PX, KotaeLineYL + AY)
                         If RedAnswer = True Then
-                            RedAnswer = False
                             e.Graphics.DrawLine(Pens.Crimson, Pn1, Pn2)
                         Else
                             e.Graphics.DrawLine(Pens.Black, Pn1, Pn2)
@@ -236,6 +235,7 @@ Public Class FormMain
                 Next
                 PFC.Dispose()
                 MyFont.Dispose()
+                Font1.Dispose()
             End If
         End If
     End Sub
@@ -398,6 +398,7 @@ Public Class FormMain
             Next
             PFC.Dispose()
             MyFont.Dispose()
+            Font1.Dispose()
         End If
     End Sub
 
@@ -446,6 +447,7 @@ Public Class FormMain
 
         'カウントのリセット
         InCorrectAnsCount = 0
+        RedAnswer = False
     End Sub
 
     Private Sub BtnNext_Click(sender As Object, e As EventArgs) Handles BtnNext.Click
@@ -795,8 +797,6 @@ Public Class FormMain
                 File.Delete(Application.StartupPath & "\Parts\result.txt")
                 TSMI成績のクリア.Enabled = False
                 TSMI今までの成績.Enabled = False
-            Else
-                Me.Close()
             End If
             ' Disposing the default instance makes the next FormConfirm access create a new one.
             .Dispose()

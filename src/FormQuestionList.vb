@@ -136,6 +136,7 @@ Public Class FormQuestionList
         SetF.Dispose( )
         '
         MyFont.Dispose( )
+        MyFont2.Dispose()
     End Sub
 
 

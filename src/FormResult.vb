@@ -180,7 +180,9 @@ Public Class FormResult
                 sf.Alignment = StringAlignment.Near
                 sf.LineAlignment = StringAlignment.Center
                 g.DrawString(str, fnt, Brushes.Black, pt, sf)
+                sf.Dispose()
             Next
+            fnt.Dispose()
         End If
     End Sub
 

@@ -67,7 +67,7 @@ Public Class LinearExpression
         Dim Minus As Boolean = False
         ' The first advice adds the note that a "(" with no number before it counts as 1. Or
         ' evaluates every operand, so Pieces(0) must have at least two characters.
-        If Pieces(0).Substring(0, 1) = "(" Or Pieces(0).Substring(0, 2) = "-(" Or Regex.IsMatch(Pieces(1).Substring(0, 1), "[-+]") Then
+        If Pieces(0).Substring(0, 1) = "(" Or Pieces(0).Substring(0, 2) = "-(" Or Regex.IsMatch(Pieces(1), "^[-+]\(") Then
             Advice.Add("分配法則を使って括弧をはずします。ただし、「(」の前が数でないときは「(」の前に「1」があると考えます。" & vbCr &
                        Space(3) & "(3x-5)-2(6x+1)" & vbCr &
                        Space(2) & "=3x-5-12x-2")
@@ -567,6 +567,7 @@ Public Class LinearExpression
             Dim Kakko1 As Integer = Fm.IndexOf("[")
             Dim Kakko2 As Integer = Fm.IndexOf("]")
             Dim SlashX As Integer = Fm.IndexOf("×")
+            If SlashX = -1 Then Return Calc
             Dim Num1 As String = "(" & Fm.Substring(Kakko1 + 1, Kakko2 - Kakko1 - 1) & ")"
             Dim Num2 As String = Fm.Substring(Kakko2 + 2, SlashX - Kakko2 - 2)
             Dim Num3 As String = Fm.Substring(SlashX + 1)

@@ -50,11 +50,8 @@ Public Class LinearExpression000
         Dim Initial As String = Fm
         If Fm.Contains("-(") Then
             Hint.Add("減法は括弧内の符号を変えて加法に直します。" & vbCr & "　　-(+2x) → +(-2x)")
-            If Fm.Contains("-(+") Then
-                Fm = Fm.Replace("-(+", "+(-")
-            Else
-                Fm = Fm.Replace("-(-", "+(+")
-            End If
+            Fm = Fm.Replace("-(+", "+(-")
+            Fm = Fm.Replace("-(-", "+(+")
             RightAns.Add(Fm)
         End If
         Hint.Add("係数の和を括弧でかこみ、文字をつけます。" & vbCr & "　　-2x+4x" & vbCr & "　=(-2+4)x")
@@ -69,7 +66,7 @@ Public Class LinearExpression000
         For Each P As String In Coeff_part
             ' The first coefficient loses its "+" so the bracket reads "(1+4)x" for "x+4x", whose
             ' terms arrive as "+1x" and "+4x".
-            If (Coeff_part.IndexOf(P) = 0) And P.StartsWith("+") Then
+            If (Fm = "(") And P.StartsWith("+") Then
                 Fm = Fm & P.Substring(1)
             Else
                 Fm = Fm & P

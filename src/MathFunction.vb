@@ -88,15 +88,17 @@ Module MathFunction
     ''' <summary>
     ''' Pieces with the same letter part are summed into the earlier one and the later one is marked
     ''' "@". Constants share the empty letter part and merge too. A sum of "+0" removes both pieces.
+    ''' Only pieces on the same side of "=" are combined.
     ''' Example: "2x-3+4x-x" gives "+5x-3".
     ''' </summary>
     Function CombineLikeTerms(Fm As String) As String
         '同類項をまとめる
         Fm = Restore(Fm)
         Dim Pieces() As String = TakeToPiece(Fm)
+        Dim eq As Integer = Array.IndexOf(Pieces, "=")
         For n1 As Integer = 0 To Pieces.Length - 1
             For n2 As Integer = n1 + 1 To Pieces.Length - 1
-                If (Pieces(n1) <> "@") And (Pieces(n2) <> "@") And (Pieces(n1) <> "=") And (Pieces(n2) <> "=") Then
+                If (Pieces(n1) <> "@") And (Pieces(n2) <> "@") And (Pieces(n1) <> "=") And (Pieces(n2) <> "=") And ((n1 > eq) = (n2 > eq)) Then
                     If VarTrim(Pieces(n1)) = VarTrim(Pieces(n2)) Then
                         If Add(Pieces(n1), Pieces(n2)) = "+0" Then
                             Pieces(n1) = "@"
@@ -143,7 +145,7 @@ Module MathFunction
             End If
         Next
         Fm = Fm & "="
-        If right.Count = 0 Then
+        If right.All(Function(P) (P = "+0") Or (P = "-0")) Then
             Fm = Fm & "+0"
         Else
             For Each P As String In right
@@ -181,7 +183,7 @@ Module MathFunction
     Function CoTrim(Term As String) As String
         ' A bare sign or nothing left after removing letters means a coefficient of 1, so "-x"
         ' gives "-1" and "x²" gives "+1".
-        Dim letter As New Regex("[a-z²³]")
+        Dim letter As New Regex("[a-zA-Z²³]")
         Term = letter.Replace(Term, "")
         Select Case Term
             Case "-"
@@ -495,9 +497,9 @@ Module MathFunction
         End If
         C1 = Up_Div.ToString : C2 = Down_Div.ToString
         If (C2 = "1") And (L2 = "") Then
-            Div2 = Sign & Make(C1 & L1)
+            Div2 = Sign & Make("+" & C1 & L1)
         Else
-            Div2 = Sign & "[" & Make(C1 & L1) & "]/[" & Make(C2 & L2) & "]"
+            Div2 = Sign & "[" & Make("+" & C1 & L1) & "]/[" & Make("+" & C2 & L2) & "]"
         End If
         Return Div2
     End Function
@@ -623,7 +625,7 @@ Module MathFunction
     End Function
     ''' <summary>
     ''' Rewrites ² and ³ as repeated factors, "3x²" to "3xx". Alp is indexed by exponent, so entries
-    ''' 0 and 1 are unused. A bracketed base starts at the first "(" of the whole string.
+    ''' 0 and 1 are unused. A bracketed base starts at the last "(" before the power sign.
     ''' </summary>
     Function PowerBreak(Fm As String) As String
         Dim Alp As String() = {"", "", "²", "³"}
@@ -633,7 +635,7 @@ Module MathFunction
                 Dim Monomial As String
                 Dim KakkoBigin As Integer
                 If Fm.Substring(au - 1, 1) = ")" Then
-                    KakkoBigin = Fm.IndexOf("(")
+                    KakkoBigin = Fm.LastIndexOf("(", au - 1)
                     Monomial = Fm.Substring(KakkoBigin, au - KakkoBigin)
                 Else
                     Monomial = Fm.Substring(au - 1, 1)

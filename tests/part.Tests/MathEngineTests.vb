@@ -46,4 +46,19 @@ Public Class MathEngineTests
             Next
         Next
     End Sub
+
+    ''' <summary>
+    ''' The rules under the steps: like terms and transposing keep each side of "=", a power repeats
+    ''' only its own bracket, a capital letter is not taken into the coefficient, a form that no
+    ''' stage uses gives no steps, and equal coefficients are each written in the bracket.
+    ''' </summary>
+    <Fact>
+    Public Sub TheRulesUnderTheStepsKeepEachPartInItsPlace()
+        Assert.Equal("+2x+3=+1x-5", CombineLikeTerms("2x+3=x-5"))
+        Assert.Equal("+2x=+0", Transpose("2x=0"))
+        Assert.Equal("2(x+1)+(x-3)(x-3)", PowerBreak("2(x+1)+(x-3)²"))
+        Assert.Equal("+3xyB", InOdr("+3yxB"))
+        Assert.Empty(New LinearExpression("[2x+1]/3÷2").ResultAns)
+        Assert.Equal({"(2+2)x", "4x", "答　4x"}, New LinearExpression000(1, "2x+2x").ResultRightAnswer)
+    End Sub
 End Class

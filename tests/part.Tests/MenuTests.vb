@@ -45,10 +45,14 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub ClearingResultsDeletesTheFileAndGreysTheMenusAtTheNextStartToo()
+    Public Sub ClearingResultsAsksThenDeletesTheFileAndGreysTheMenusAtTheNextStartToo()
         File.WriteAllLines(ResultFile, {"1,3,3"})
         RunUi(Sub()
                   Dim Main As FormMain = StartDrill(1)
+                  ' いいえ only cancels the clearing.
+                  WhenShown(Of FormConfirm)(Sub(F) F.BtnNo.PerformClick())
+                  Main.TSMI成績のクリア.PerformClick()
+                  Assert.True(File.Exists(ResultFile) And Main.Visible And Main.TSMI成績のクリア.Enabled)
                   WhenShown(Of FormConfirm)(Sub(F) F.BtnYes.PerformClick())
                   Main.TSMI成績のクリア.PerformClick()
                   Assert.False(File.Exists(ResultFile))
