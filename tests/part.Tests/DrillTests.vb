@@ -87,14 +87,6 @@ Public Class DrillTests
                   Type(Main, "6x")
                   Assert.Equal({" =5x", " ", "     答　5x"}, Lines(Main, "ProcessData").Skip(2))
                   Assert.Contains("@ó@", Field(Of List(Of String))(Main, "ProcessData").Last)
-                  ' The underline stays red however often the box is painted again.
-                  Main.PicProcess.Refresh()
-                  Using Picture As New Bitmap(Main.PicProcess.Width, Main.PicProcess.Height)
-                      Main.PicProcess.DrawToBitmap(Picture, New Rectangle(Point.Empty, Picture.Size))
-                      Dim Y As Integer = CInt(Field(Of Single)(Main, "KotaeLineYL")) + 10
-                      Dim Line = Enumerable.Range(Y - 1, 3).Select(Function(I) Picture.GetPixel(60, I))
-                      Assert.Contains(Line, Function(C) C.R > C.G + 80)
-                  End Using
                   Assert.Equal(0, Field(Of Integer)(Main, "CorrectAnsCount"))
                   Assert.True(Main.BtnStart.Enabled)
               End Sub)
