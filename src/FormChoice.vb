@@ -41,7 +41,6 @@ Public Class FormChoice
     End Sub
 
     Private Sub BtnOK_Click(sender As Object, e As EventArgs) Handles BtnOK.Click
-        Dim RBList As New List(Of RadioButton)
         For Each objCon As Object In GBxStage.Controls
             Dim RB As RadioButton = objCon
             If RB.Checked Then Stage = CInt(RB.Name.Replace("RBStage", ""))

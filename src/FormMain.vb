@@ -656,8 +656,7 @@ Public Class FormMain
             TSMI成績のクリア.Enabled = True
 
             '   TryOrNot
-            Dim TryForm As FormTryOrNot = FormTryOrNot
-            With TryForm
+            With FormTryOrNot
                 .StartPosition = FormStartPosition.CenterParent
                 .ShowDialog(Me)
                 If .DialogResult = DialogResult.Yes Then
@@ -749,14 +748,13 @@ Public Class FormMain
         Dim Remain As Integer = Answer(Odr).Length - TxtMyAns.Text.Length
         Dim R As String = "(残り " & Remain & " 文字)"
 
-        Dim C As Color = Color.FromArgb(00, 103, 188)
         LblRemain.ForeColor = Color.DodgerBlue
         LblRemain.Text = R
     End Sub
 
     Private Sub WrongAnswerShow(ByVal Message As String)
         '1.位置
-        Dim Pnt As New Point(0 + 0, 0 + TxtMyAns.Height)
+        Dim Pnt As New Point(0, TxtMyAns.Height)
 
         '2.内容
         Dim ErrorMsg As String
@@ -780,13 +778,11 @@ Public Class FormMain
     End Sub
 
     Private Sub TSMI問題一覧_Click(sender As Object, e As EventArgs) Handles TSMI問題一覧.Click
-        Dim QForm As FormQuestionList = FormQuestionList
-        QForm.Show()
+        FormQuestionList.Show()
     End Sub
 
     Private Sub TSMI今までの成績_Click(sender As Object, e As EventArgs) Handles TSMI今までの成績.Click
-        Dim RForm As FormResult = FormResult
-        RForm.Show()
+        FormResult.Show()
     End Sub
 
     Private Sub TSMI成績のクリア_Click(sender As Object, e As EventArgs) Handles TSMI成績のクリア.Click
@@ -804,7 +800,6 @@ Public Class FormMain
     End Sub
 
     Private Function GetStage(ByVal result As String) As String
-        GetStage = ""
         Dim CommaIndex As Integer = result.IndexOf(",")
         ' The stage is the text before the first comma; a line with no comma makes Substring
         ' throw.
@@ -829,11 +824,11 @@ Public Class FormMain
         Dim WinLocation As String = X & "," & Y
         ' Passes the form's lower-left corner as "X,Y" so the keyboard opens below it; Left 100,
         ' Top 50 and Height 530 give "100,580".
-        Dim SKProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(Application.StartupPath & "\Parts\" & "SKLinearExpre.exe", WinLocation)
+        System.Diagnostics.Process.Start(Application.StartupPath & "\Parts\" & "SKLinearExpre.exe", WinLocation)
     End Sub
 
     Private Sub TSMI操作説明_Click(sender As Object, e As EventArgs) Handles TSMI操作説明.Click
-        Dim Prc As System.Diagnostics.Process = System.Diagnostics.Process.Start(Application.StartupPath & "\Parts\" & "１次式の計算指南操作説明書.pdf")
+        System.Diagnostics.Process.Start(Application.StartupPath & "\Parts\" & "１次式の計算指南操作説明書.pdf")
 
     End Sub
 
@@ -843,20 +838,17 @@ Public Class FormMain
     End Sub
 
     Private Sub FormMain_Closed(sender As Object, e As EventArgs) Handles Me.Closed
-        Dim ResultFm As FormResult = FormResult
         ' Every close of this form closes the list and result windows and returns to stage
         ' selection.
-        If ResultFm.Visible = True Then
-            ResultFm.Close()
+        If FormResult.Visible = True Then
+            FormResult.Close()
         End If
 
-        Dim QuestionFm As FormQuestionList = FormQuestionList
-        If QuestionFm.Visible = True Then
-            QuestionFm.Close()
+        If FormQuestionList.Visible = True Then
+            FormQuestionList.Close()
         End If
 
-        Dim ChoiceFm As FormChoice = FormChoice
-        ChoiceFm.Show()
+        FormChoice.Show()
 
     End Sub
 End Class

@@ -146,8 +146,7 @@ Public Class FormResult
 
     Private Function GetStage(result As String) As String       'ステージ部分を取り出す
         Dim Index As Integer = result.IndexOf(",")
-        Dim Num As String = result.Substring(0, Index)
-        Return Num
+        Return result.Substring(0, Index)
     End Function
 
     '------------------------------------------------------------------------------------------------

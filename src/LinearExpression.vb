@@ -64,7 +64,6 @@ Public Class LinearExpression
     Private Sub Calc10(ByVal Fm As String)
         Dim Pieces() As String
         Pieces = Fm.TakeToPiece
-        Dim Minus As Boolean = False
         ' The first advice adds the note that a "(" with no number before it counts as 1. Or
         ' evaluates every operand, so Pieces(0) must have at least two characters.
         If Pieces(0).Substring(0, 1) = "(" Or Pieces(0).Substring(0, 2) = "-(" Or Regex.IsMatch(Pieces(1), "^[-+]\(") Then
@@ -266,8 +265,7 @@ Public Class LinearExpression
                    Space(3) & "(-8x)÷2" & vbCrLf &
                    Space(2) & "=(-8x)×1/2")
 
-        Dim Junk As New List(Of String)
-        Junk = Fm.Split("÷").ToList
+        Dim Junk As List(Of String) = Fm.Split("÷").ToList
         Dim Fm1 As String = Junk(0)
         Dim Fm2 As String = Junk(1)
         ' Same reciprocal handling as in Calc8.

@@ -80,8 +80,7 @@ Module MathFunction
         Next
         Fm = Fm.Replace("-", "@-") : Fm = Fm.Replace("+", "@+") : Fm = Fm.Replace("=", "@=")
         Fm = Fm.Replace("#", "+") : Fm = Fm.Replace("$", "-")
-        Dim Pieces As New List(Of String)
-        Pieces = Fm.Split("@").ToList
+        Dim Pieces As List(Of String) = Fm.Split("@").ToList
         If Pieces(0) = "" Then Pieces.RemoveAt(0)
         Return Pieces.ToArray
     End Function
