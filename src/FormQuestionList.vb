@@ -66,8 +66,8 @@ Public Class FormQuestionList
             If item > MaxY Then MaxY = item
         Next
 
-        ' 28.6 is twice FullWidth, leaving room after the segment that starts furthest right.
-        PicQuestionList.Width = MaxX + 28.6F
+        ' Two full-width pitches leave room after the segment that starts furthest right.
+        PicQuestionList.Width = MaxX + FullWidth * 2
         ' One LFU above and one below the lowest start; for MaxY 200 the height is 244.
         PicQuestionList.Height = LFU + MaxY + LFU
         Me.ClientSize = New Size(PicQuestionList.Location.X + PicQuestionList.Width + 12,
@@ -97,7 +97,7 @@ Public Class FormQuestionList
 
         'フォントの設定
         Dim SetF As New Drawing.Text.PrivateFontCollection
-        SetF.AddFontFile(Application.StartupPath & "\Parts\MathAppli.ttf")
+        SetF.AddFontFile(Application.StartupPath & "\Parts\" & FormMain.BaseFontName)
         ' The math font is rebuilt on every paint and disposed at the end of it.
         MyFont = New Font(SetF.Families(0), 12.5F)
         MyFont2 = New Font("メイリオ", MyFontSize)
