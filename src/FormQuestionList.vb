@@ -31,11 +31,8 @@ Public Class FormQuestionList
             Num += 1
         Next
 
-        '<<< Editing String>>>
-        '<<< Step2:Editing 設問数×色×"文字列【スペース】型"の文字列>>>
         Dim MyBPD As New BuildPaintData(WorkList, PicQuestionList)
         Dim ListRetun As List(Of String) = MyBPD.Result( )       '色×文字列【位置】型が戻る
-        '<<< Edited>>>
 
         'Pix計算に使用するList
         Dim PTempX As New List(Of String)                   '文字列
