@@ -108,14 +108,12 @@ Public Class FormQuestionList
 
                 Dim WorkT1 As String = Workt(0)     '文字列
                 Dim WorkT2 As String = Workt(1)     'フォント
-                Dim MyF As Font
+                Dim F1 As Font
 
-                ' The local MyF shadows the constant, so the class-qualified name is needed to
-                ' compare against the "MyF" font tag.
-                If WorkT2 = FormQuestionList.MyF Then       '計算文字用フォント選択
-                    MyF = MyFont
+                If WorkT2 = MyF Then       '計算文字用フォント選択
+                    F1 = MyFont
                 Else
-                    MyF = MyFont2                              '通常文字用フォント
+                    F1 = MyFont2                              '通常文字用フォント
                 End If
 
                 Dim WorkT3 As String = Workt(2)     '色
@@ -126,7 +124,7 @@ Public Class FormQuestionList
 
                 e.Graphics.SmoothingMode =
                             Drawing2D.SmoothingMode.HighQuality     'オブジェク散を滑らかにする
-                e.Graphics.DrawString(WorkT1, MyF, MyB, PX, PY)
+                e.Graphics.DrawString(WorkT1, F1, MyB, PX, PY)
             Next
         Next
 
