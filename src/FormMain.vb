@@ -41,12 +41,12 @@ Public Class FormMain
 
     Public RedAnswer As Boolean
     ' The answer box's font comes from this collection, so it stays open while the form lives.
-    Dim PFC As New System.Drawing.Text.PrivateFontCollection()
+    Dim AnswerPFC As New System.Drawing.Text.PrivateFontCollection()
     Private Sub FormMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         '1.フォント
         ' The font file must exist under Parts; Families(0) is the single family it adds.
-        PFC.AddFontFile(Application.StartupPath & "\Parts\" & BaseFontName)
-        MyFont = New Font(PFC.Families(0), 13)
+        AnswerPFC.AddFontFile(Application.StartupPath & "\Parts\" & BaseFontName)
+        MyFont = New Font(AnswerPFC.Families(0), 13)
 
         '2.メインフォームコントロールの初期設置
         Dim Margine As Integer = 12
