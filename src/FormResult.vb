@@ -57,7 +57,7 @@ Public Class FormResult
         'データテーブル作成
         DT = New DataTable
         'データテーブルを定義
-        DT.Columns.Add(New DataColumn("氏名", GetType(String)))
+        DT.Columns.Add(New DataColumn("学習内容", GetType(String)))
         DT.Columns.Add(New DataColumn("得点", GetType(Integer)))
         DT.Columns.Add(New DataColumn("問題数", GetType(Integer)))
         DT.Columns.Add(New DataColumn("正答数", GetType(Integer)))

@@ -32,7 +32,7 @@ Public Class MenuTests
                   Assert.True(Result.Visible)
                   Dim Table As DataTable = Result.Chart1.DataSource
                   Assert.Equal({" 1　文字をふくむ項の加減　2x+3x", " 2　文字をふくむ項と数の項の加減　2x+1+…", " 4　文字をふくむ項と数の乗法　-3x×5", " 9　分母が数の１次式と数の乗法　[2x+1]/…"},
-                               Table.Rows.Cast(Of DataRow).Select(Function(R) R("氏名")))
+                               Table.Rows.Cast(Of DataRow).Select(Function(R) R("学習内容")))
                   Assert.Equal({77, 0, 33, 60}, Table.Rows.Cast(Of DataRow).Select(Function(R) CInt(R("得点"))))
                   ' FormResult writes "問題数…正答数…" at the end of each bar once the chart is drawn.
                   Using Picture As New Bitmap(Result.Chart1.Width, Result.Chart1.Height)
